@@ -1,0 +1,13 @@
+Imports System.Net.Mail
+
+Namespace Polst.BusinessLogic
+    ''' <summary>Mails an exception to the address in appSettings, as Web.config's mailSettings deliver.</summary>
+    Public Class ErrorHandler
+        Public Sub SendErrorEmail(ex As Exception)
+            Using message As New MailMessage(ConfigurationManager.AppSettings("ErrorMailFrom"), ConfigurationManager.AppSettings("ErrorMailTo"),
+                                             "Error: " & ex.Message, ex.ToString()), client As New SmtpClient()
+                client.Send(message)
+            End Using
+        End Sub
+    End Class
+End Namespace
