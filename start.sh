@@ -15,7 +15,7 @@ service postgresql start
 as_postgres() { su postgres -c "psql -q -tA -c \"$1\""; }
 [ "$(as_postgres "SELECT 1 FROM pg_roles WHERE rolname = 'polst'")" = 1 ] || as_postgres "CREATE ROLE polst LOGIN PASSWORD 'polst'"
 [ "$(as_postgres "SELECT 1 FROM pg_database WHERE datname = 'polst'")" = 1 ] || as_postgres "CREATE DATABASE polst OWNER polst"
-PGPASSWORD=polst psql -q -h 127.0.0.1 -U polst -d polst -v ON_ERROR_STOP=1 -f src/App_Data/schema.sql
+PGPASSWORD=polst PGOPTIONS=--client-min-messages=warning psql -q -h 127.0.0.1 -U polst -d polst -v ON_ERROR_STOP=1 -f src/App_Data/schema.sql
 
 # Stops the servers that an earlier start left running.
 mkdir -p $run /tmp/polst-mail

@@ -36,8 +36,9 @@ Partial Class Apps_Users
         ElseIf e.Argument = "RebindAndNavigate" Then
             RadGrid1.MasterTableView.SortExpressions.Clear()
             RadGrid1.MasterTableView.GroupByExpressions.Clear()
-            ' Page indexes start at zero, so three pages give index 2. PageCount here comes from
-            ' the previous binding.
+            ' Bound first, so PageCount counts the users added since the last binding. Page indexes
+            ' start at zero, so three pages give index 2.
+            RadGrid1.Rebind()
             RadGrid1.MasterTableView.CurrentPageIndex = RadGrid1.MasterTableView.PageCount - 1
             RadGrid1.Rebind()
         End If
