@@ -42,7 +42,12 @@ Namespace Polst.BusinessLogic
         End Function
 
         Public Overrides Function ResetPassword(username As String, answer As String) As String
-            Dim password As String = Membership.GeneratePassword(10, MinRequiredNonAlphanumericCharacters)
+            ' Mono's GeneratePassword may give "<" or "&", which request validation refuses at sign-in
+            ' and the page's label would show as markup.
+            Dim password As String
+            Do
+                password = Membership.GeneratePassword(10, MinRequiredNonAlphanumericCharacters)
+            Loop While password.IndexOfAny("<&".ToCharArray()) >= 0
             If Execute("UPDATE users SET password = @p1 WHERE username = @p0", username, password) = 0 Then
                 Throw New ProviderException("The user was not found.")
             End If

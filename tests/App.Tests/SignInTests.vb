@@ -10,7 +10,22 @@ Public Class SignInTests
         Dim admin As Browser = Browser.SignedIn("admin", "Admin#2026")
         Assert.EndsWith("/Users.aspx", admin.Url)
         Assert.Contains("ddlUserType", admin.Html)
+    End Sub
 
-        Assert.Contains("Login.aspx", Browser.SignedIn("admin", "wrong").Url)
+    <Fact>
+    Public Sub NonAdminGetsNoAccessAndWrongOrInactiveSignInsAreRefused()
+        Dim admin As Browser = Browser.SignedIn("admin", "Admin#2026")
+        Dim name As String = Browser.NewName()
+        admin.CreateUser(name, "pw", "rblRole", "user")
+        Assert.Contains("Login.aspx", Browser.SignedIn(name, "wrong").Url)
+
+        Dim user As Browser = Browser.SignedIn(name, "pw")
+        Assert.EndsWith("/apps/NoAccess.aspx", user.Url)
+        user.Open("ManageUser.aspx")
+        Assert.EndsWith("/apps/NoAccess.aspx", user.Url)
+
+        Dim inactive As String = Browser.NewName()
+        admin.CreateUser(inactive, "pw", "chkAccountActive", Nothing)
+        Assert.Contains("Login.aspx", Browser.SignedIn(inactive, "pw").Url)
     End Sub
 End Class
