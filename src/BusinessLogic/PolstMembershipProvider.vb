@@ -14,7 +14,6 @@ Namespace Polst.BusinessLogic
         Public Overrides Sub Initialize(name As String, config As NameValueCollection)
             If config("maxInvalidPasswordAttempts") IsNot Nothing Then
                 _MaxInvalidPasswordAttempts = CInt(config("maxInvalidPasswordAttempts"))
-                config.Remove("maxInvalidPasswordAttempts")
             End If
             MyBase.Initialize(name, config)
         End Sub
