@@ -253,7 +253,7 @@ Partial Class Apps_ManageUser
             Dim currentUser As MembershipUser = Membership.GetUser(Request.Params("user"))
             ' The generated password is returned only by this call and is shown once in
             ' lblNewPassword.
-            Dim sPassword As String = currentUser.ResetPassword("Diet Coke")
+            Dim sPassword As String = currentUser.ResetPassword()
             lblNewPassword.Text = sPassword
         Catch th As Threading.ThreadAbortException
             'Ignore can get when response.redirect is called
