@@ -125,21 +125,21 @@ Partial Class Apps_ManageUser
                 btnResetPassword.Enabled = True
             End If
 
-            Dim lidtem As ListItem = rblRole.Items.FindByValue(oUserInfo.Role)
-            If Not IsNothing(lidtem) Then
+            Dim liRole As ListItem = rblRole.Items.FindByValue(oUserInfo.Role)
+            If Not IsNothing(liRole) Then
                 ' Any existing selection is cleared first, so only the stored role ends up
                 ' selected.
                 rblRole.SelectedIndex = -1
-                lidtem.Selected = True
+                liRole.Selected = True
             End If
 
             ' The selection is cleared so an account with no certificate, or an inactive one,
             ' shows the blank item.
             ddlCert.SelectedIndex = -1
             If Not IsNothing(oUserInfo.CertId) Then
-                Dim lid As ListItem = ddlCert.Items.FindByValue(oUserInfo.CertId)
-                If Not IsNothing(lid) Then
-                    lid.Selected = True
+                Dim liCert As ListItem = ddlCert.Items.FindByValue(oUserInfo.CertId)
+                If Not IsNothing(liCert) Then
+                    liCert.Selected = True
                 End If
             End If
 
