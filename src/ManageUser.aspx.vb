@@ -213,13 +213,10 @@ Partial Class Apps_ManageUser
                 Else
                     'CREATE A NEW USER
                     Try
-                        Dim Email As String = txtEmail.Text.Trim()
-                        Dim FirstName As String = txtFName.Text.Trim
-                        Dim LastName As String = txtLName.Text.Trim
                         Dim oUserProvider As UserProvider = New UserProvider()
                         oUserProvider.CreateUser(txtUsername.Text.Trim(), txtPassword1.Text, _
-                                                 rblRole.SelectedValue, Email, FirstName, _
-                                                 LastName, chkAccountActive.Checked, _
+                                                 rblRole.SelectedValue, txtEmail.Text.Trim(), txtFName.Text.Trim, _
+                                                 txtLName.Text.Trim, chkAccountActive.Checked, _
                                                  txtLicense.Text.Trim, txtPhoneNumber.Text, _
                                                  rblAccessLevel.SelectedValue, chkEpolstSigner.Checked, certID)
 
@@ -253,8 +250,7 @@ Partial Class Apps_ManageUser
             Dim currentUser As MembershipUser = Membership.GetUser(Request.Params("user"))
             ' The generated password is returned only by this call and is shown once in
             ' lblNewPassword.
-            Dim sPassword As String = currentUser.ResetPassword()
-            lblNewPassword.Text = sPassword
+            lblNewPassword.Text = currentUser.ResetPassword()
         Catch th As Threading.ThreadAbortException
             'Ignore can get when response.redirect is called
         Catch ex As Exception
